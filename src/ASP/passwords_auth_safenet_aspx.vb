@@ -12,6 +12,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class passwords_auth_safenet_aspx
         Inherits Global.passwords_auth_safenet
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/passwords/auth/safenet.aspx"
@@ -532,7 +533,6 @@ Namespace ASP
         Protected Overrides Sub FrameworkInitialize()
             MyBase.FrameworkInitialize()
             BuildControlTree(Me)
-            Me.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Disabled
         End Sub
 
         ''' <summary>
